@@ -76,6 +76,7 @@ Partial Class fMain_C
         Me.cTray.BalloonTipIcon = System.Windows.Forms.ToolTipIcon.Info
         Me.cTray.BalloonTipText = "프린터전송..."
         Me.cTray.BalloonTipTitle = "프린트데몬"
+        Me.cTray.ContextMenuStrip = Me.cContextMenuStrip
         Me.cTray.Icon = CType(resources.GetObject("cTray.Icon"), System.Drawing.Icon)
         Me.cTray.Text = "Print Daemon"
         Me.cTray.Visible = True

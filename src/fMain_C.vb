@@ -44,6 +44,7 @@ Public Class fMain_C
     End Sub
 
     Private Sub cTray_DoubleClick(sender As Object, e As EventArgs) Handles cTray.DoubleClick
+        cOpen_Click(sender, e)
     End Sub
 
     Private Sub cOpen_Click(sender As Object, e As EventArgs) Handles cOpen.Click
@@ -75,7 +76,7 @@ Public Class fMain_C
         Me.Visible = False
         Me.WindowState = FormWindowState.Minimized
         ' -1 marks the port as not ready until StartListening overwrites it with the bound port.
-        RegistryUtil.SetValue_C("PrintSocketPort", -1, False, RegistryValueKind.String)
+        RegistryUtil.SetValue_C("PrintSocketPort", "-1", False, RegistryValueKind.String)
         iSocketPort = 12110
         ' Scans upward from 12110 for a port with no active connection or listener. For example,
         ' if 12110 and 12111 are busy, 12112 is used. If all 101 checks fail, the loop leaves
@@ -150,7 +151,7 @@ Public Class fMain_C
 
             ' InitForm stores -1 before this thread starts, so the port is written here only after
             ' Bind and Listen succeed. A stored port was actually listening when it was written.
-            RegistryUtil.SetValue_C("PrintSocketPort", iSocketPort, False, RegistryValueKind.String)
+            RegistryUtil.SetValue_C("PrintSocketPort", iSocketPort & "", False, RegistryValueKind.String)
             LogUtil.WriteStatusLog_C("[POS PrintDaemon] sockerServer: start")
             ' Start listening for connections.
             While True
@@ -340,12 +341,12 @@ Public Class fMain_C
             ' POS58 keeps the 32 or 40 column count and waits 2500 ms between the two prints.
             ' Other printers use maxTextPerLine (default 42) and wait 1000 ms.
             If payload.printerType.Equals("POS58") Then
-                BillPrintRun(portName, baudRate, result_A, lineCount)
+                result = BillPrintRun(portName, baudRate, result_A, lineCount)
                 CommonUtil.Delay_C(2500)
                 BillPrintRun(portName, baudRate, result_B, lineCount)
             Else
                 lineCount = CommonUtil.Nvl_C(payload.maxTextPerLine, "42")
-                BillPrintRun(portName, baudRate, result_A, lineCount)
+                result = BillPrintRun(portName, baudRate, result_A, lineCount)
                 CommonUtil.Delay_C(1000)
                 BillPrintRun(portName, baudRate, result_B, lineCount)
             End If
@@ -355,7 +356,7 @@ Public Class fMain_C
         Return result
     End Function
 
-    Private Sub BillPrintRun(ByVal portName As String, ByVal baudRate As Integer, ByVal template As String, ByVal lineCount As Integer)
+    Private Function BillPrintRun(ByVal portName As String, ByVal baudRate As Integer, ByVal template As String, ByVal lineCount As Integer) As Boolean
 
         Dim IsUsb As Boolean = False
         ' A port name that exactly matches an installed printer name is printed through the
@@ -378,13 +379,14 @@ Public Class fMain_C
                 If billPrinter.IsOpen Then
                     billPrinter.PrintBill_C(template)
                     billPrinter.ComClose_C()
+                    Return True
                 End If
             End If
         Else
-            billPrinter.PrintDriveBill_C(portName, template)
+            Return billPrinter.PrintDriveBill_C(portName, template)
         End If
 
-    End Sub
+    End Function
 
 
     ''' <summary>
