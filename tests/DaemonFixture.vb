@@ -22,14 +22,27 @@ Public Class DaemonFixture
             Root = Path.GetDirectoryName(Root.TrimEnd("/"c))
         Loop
         blocker.Start()
-        RegistryUtil.SetValue_C("PrintSocketPort", "", False)
         daemon = Process.Start(New ProcessStartInfo("bash", Path.Combine(Root, "stubs/start.sh")) With {.UseShellExecute = False})
         Dim deadline As DateTime = DateTime.Now.AddSeconds(90)
-        Do Until Port > 0 OrElse DateTime.Now > deadline
+        Do Until Listening() OrElse DateTime.Now > deadline
             Thread.Sleep(250)
-            Port = CommonUtil.NvlToInt32_C(RegistryUtil.GetValue_C("PrintSocketPort", False), -1)
+            ' Read only: a key this process created itself is not read again from Mono's files.
+            Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\PrintDaemon\ServerInfo")
+                If key IsNot Nothing Then Port = CommonUtil.NvlToInt32_C(key.GetValue("PrintSocketPort"), -1)
+            End Using
         Loop
     End Sub
+
+    ' A port left in the registry by an earlier run counts only once a listener holds it.
+    Private Function Listening() As Boolean
+        Try
+            Using client As New TcpClient("127.0.0.1", Port)
+                Return True
+            End Using
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
 
     Public Shared Function Send(ByVal port As Integer, ByVal request As String) As JObject
         Using client As New TcpClient("127.0.0.1", port), reply As New MemoryStream
