@@ -46,7 +46,9 @@ mkdir -p "$SERIALCOMM"
 echo "<values><value name=\"\\Device\\Serial0\" type=\"string\">$RUN/ttyS0</value>" \
     "<value name=\"\\Device\\Serial1\" type=\"string\">$RUN/ttyS1</value></values>" > "$SERIALCOMM/values.xml"
 
-pgrep -x cupsd >/dev/null || cupsd </dev/null >/dev/null 2>&1
-until LC_ALL=C lpstat -r 2>/dev/null | grep -q "scheduler is running"; do sleep 0.2; done
+until LC_ALL=C lpstat -r 2>/dev/null | grep -q "scheduler is running"; do
+    pgrep -x cupsd >/dev/null || cupsd </dev/null >/dev/null 2>&1
+    sleep 0.2
+done
 lpstat -v ReceiptPrinter >/dev/null 2>&1 || lpadmin -p ReceiptPrinter -E -v ipp://localhost/printers/none
 
