@@ -33,8 +33,10 @@ Public Class DaemonFixture
         Loop
     End Sub
 
-    ' A port left in the registry by an earlier run counts only once a listener holds it.
+    ' A port left in the registry by an earlier run counts only once a listener other than the
+    ' fixture's own holds it.
     Private Function Listening() As Boolean
+        If Port = 12110 Then Return False
         Try
             Using client As New TcpClient("127.0.0.1", Port)
                 Return True
