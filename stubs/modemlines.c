@@ -1,7 +1,8 @@
 /* Stand-in, not part of PrintDaemon: a pseudo-terminal has no modem lines, so Mono's
  * SerialPort.Open fails on one with "Inappropriate ioctl for device" when it sets DTR and RTS.
- * Loaded with LD_PRELOAD by stubs/start.sh, this answers the modem-line ioctls with success on a
- * terminal that lacks them; every other call goes to the real ioctl unchanged. */
+ * Built by stubs/host.sh and loaded with LD_PRELOAD by stubs/start.sh, this answers the
+ * modem-line ioctls with success on a terminal that lacks them; every other call goes to the
+ * real ioctl unchanged. */
 #define _GNU_SOURCE
 #include <dlfcn.h>
 #include <stdarg.h>

@@ -1,4 +1,4 @@
-/* Stand-in for Windows' shell32, not part of PrintDaemon: built by stubs/start.sh to
+/* Stand-in for Windows' shell32, not part of PrintDaemon: built by stubs/host.sh to
  * libshell32.so, which Mono finds on LD_LIBRARY_PATH for WinUtil.SHGetFolderPath. It answers the
  * local application-data folder (CSIDL_LOCAL_APPDATA) of the user running it, as Mono places it:
  * $XDG_DATA_HOME, else ~/.local/share. */

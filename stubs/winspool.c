@@ -1,4 +1,4 @@
-/* Stand-in for Windows' winspool.Drv, not part of PrintDaemon: built by stubs/start.sh to
+/* Stand-in for Windows' winspool.Drv, not part of PrintDaemon: built by stubs/host.sh to
  * libwinspool.Drv.so, which Mono finds on LD_LIBRARY_PATH for WinUtil's DllImports. It has only
  * the calls RawPrinterUtil makes. OpenPrinterW opens only a printer that CUPS lists; each
  * document's bytes, as written, are appended to <WINSPOOL_DIR>/<printer name>.prn. */
