@@ -27,7 +27,8 @@ if ! locale -a | grep -qx ko_KR.utf8; then
     locale-gen >/dev/null
 fi
 
-if [ "${DISPLAY:-:99}" = :99 ] && [ ! -e /tmp/.X11-unix/X99 ]; then
+if [ "${DISPLAY:-:99}" = :99 ] && ! pgrep -f "^Xvfb :99" >/dev/null; then
+    rm -f /tmp/.X99-lock /tmp/.X11-unix/X99   # left by a server that no longer runs
     setsid Xvfb :99 >/dev/null 2>&1 &
     while [ ! -e /tmp/.X11-unix/X99 ]; do sleep 0.1; done
 fi
@@ -35,6 +36,7 @@ fi
 mkdir -p ~/.mono/registry/CurrentUser/software
 
 if ! pgrep -f "link=$RUN/ttyS0" >/dev/null; then
+    rm -f "$RUN/printer-end"
     setsid socat pty,raw,echo=0,link="$RUN/ttyS0" pty,raw,echo=0,link="$RUN/printer-end" >/dev/null 2>&1 &
     while [ ! -e "$RUN/printer-end" ]; do sleep 0.1; done
     setsid python3 "$ROOT/stubs/escpos_printer.py" "$RUN/printer-end" "$RUN/paper.bin" >/dev/null 2>&1 &

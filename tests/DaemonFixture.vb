@@ -24,7 +24,8 @@ Public Class DaemonFixture
         blocker.Start()
         daemon = Process.Start(New ProcessStartInfo("bash", Path.Combine(Root, "stubs/start.sh")) With {.UseShellExecute = False})
         Dim deadline As DateTime = DateTime.Now.AddSeconds(90)
-        Do Until Listening() OrElse DateTime.Now > deadline
+        Do Until Listening()
+            If daemon.HasExited OrElse DateTime.Now > deadline Then Throw New InvalidOperationException("The daemon did not start listening.")
             Thread.Sleep(250)
             ' Read only: a key this process created itself is not read again from Mono's files.
             Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\PrintDaemon\ServerInfo")
