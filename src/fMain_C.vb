@@ -184,9 +184,9 @@ Public Class fMain_C
                         ' connection. The reply is sent without any terminator.
                         If data.IndexOf("{EOF}") > -1 Then
                             p_msg = ProcessRun(data)
-                            data = String.Empty
                             resetControl(Me.rtbMsg)
                             setTextToControl(Me.rtbMsg, String.Format("Text received : {0}", data))
+                            data = String.Empty
                             Dim msg As Byte() = Encoding.UTF8.GetBytes(p_msg)
                             handler.Send(msg)
                         End If

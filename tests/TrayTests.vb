@@ -54,6 +54,7 @@ Public Class TrayTests
         ClickMenu("cOpen")
         Assert.True(OnForm(Function() form.Visible))
         WaitUntil(Function() OnForm(Function() form.rtbMsg.Text).Contains("Waiting for a connection..."))
+        Assert.Contains("Text received : {""type"":""TRAY""}{EOF}", OnForm(Function() form.rtbMsg.Text))
         ClickMenu("cExit")
     End Sub
 
