@@ -34,7 +34,8 @@ Module ModUtil
     End Function
 
     ''' <summary>
-    ''' Uses the same column rule as Mid_C, with width tested through AscW.
+    ''' Uses the same column rule as Mid_C, with width tested through AscW: any character beyond
+    ''' ASCII, two bytes in ksc5601, counts as two columns.
     ''' </summary>
     Function MidW_C(ByVal Str As String, ByVal StartPoint As Integer, ByVal StrLength As Integer) As String
         '-----------------------------------------------------------------------------
@@ -46,7 +47,7 @@ Module ModUtil
 
 
         For nenLnCounter = 1 To Str.Length
-            If (AscW(Mid(Str, nenLnCounter, 1)) < 0) Then
+            If (AscW(Mid(Str, nenLnCounter, 1)) > 127) Then
                 newSp = newSp + 2
             Else
                 newSp = newSp + 1

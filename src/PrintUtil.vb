@@ -68,11 +68,23 @@ Public Class PrintUtil
     End Sub
 
     ''' <summary>
-    ''' Writes the receipt to the open port in code page 949, so that Hangul prints.
+    ''' Writes the receipt to the open port in code page 949, so that Hangul prints. A GS ( k
+    ''' command (the QR code), whose pL pH count the bytes after them, goes as TemplateClass carries
+    ''' it: one byte per character.
     ''' </summary>
     Public Sub PrintBill_C(ByVal template As String)
-        Dim data As Byte() = Encoding.GetEncoding("ks_c_5601-1987").GetBytes(CommandText_C(template))
-        comPort.Write(data, 0, data.Length)
+        Dim text As String = CommandText_C(template)
+        Dim data As New List(Of Byte)
+        Dim start As Integer = 0
+        Dim command As Integer = text.IndexOf(ChrW(29) & "(k", StringComparison.Ordinal)
+        While command > -1 AndAlso command + 4 < text.Length
+            data.AddRange(Encoding.GetEncoding("ks_c_5601-1987").GetBytes(text.Substring(start, command - start)))
+            start = Math.Min(command + 5 + AscW(text(command + 3)) + AscW(text(command + 4)) * 256, text.Length)
+            data.AddRange(Encoding.GetEncoding("ISO-8859-1").GetBytes(text.Substring(command, start - command)))
+            command = text.IndexOf(ChrW(29) & "(k", start, StringComparison.Ordinal)
+        End While
+        data.AddRange(Encoding.GetEncoding("ks_c_5601-1987").GetBytes(text.Substring(start)))
+        comPort.Write(data.ToArray(), 0, data.Count)
     End Sub
 
     Public Function PrintDriveBill_C(ByVal printerName As String, ByVal template As String) As Boolean

@@ -25,7 +25,7 @@ Public Class RawPrinterUtil
         pDI.pDataType = "RAW"
 
         '- Open a handle to the printer
-        If (WinUtil.OpenPrinter_C(szPrinterName, hPrinter, 0)) Then
+        If (WinUtil.OpenPrinter_C(szPrinterName, hPrinter, IntPtr.Zero)) Then
             '- Start a document
             If (WinUtil.StartDocPrinter_C(hPrinter, 1, pDI)) Then
                 '- Start a page
@@ -87,8 +87,7 @@ Public Class RawPrinterUtil
         Dim dwCount As Int32
         Dim bSuccess As Boolean = False
 
-        ' bSuccess means only that conversion and hand-off finished without an exception; it does
-        ' not carry SendBytesToPrinter_C's return value.
+        ' bSuccess is SendBytesToPrinter_C's return value, and False after an exception.
         Try
             ' How many bytes are in the string?
             dwCount = CommonUtil.GetByteSize_C(szString)
@@ -96,11 +95,10 @@ Public Class RawPrinterUtil
             ' the string to ANSI text.
             pBytes = Runtime.InteropServices.Marshal.StringToCoTaskMemAnsi(szString)
             ' Send the converted ANSI string to the printer.
-            SendBytesToPrinter_C(szPrinterName, pBytes, dwCount)
+            bSuccess = SendBytesToPrinter_C(szPrinterName, pBytes, dwCount)
             ' The buffer from StringToCoTaskMemAnsi must stay allocated until the send returns, so
             ' it is freed only afterwards.
             Runtime.InteropServices.Marshal.FreeCoTaskMem(pBytes)
-            bSuccess = True
         Catch ex As Exception
         End Try
 

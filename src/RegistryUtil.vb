@@ -131,6 +131,7 @@ Public Class RegistryUtil
                 If Not parentKey Is Nothing Then
                     ' Software is only checked for existence; the real parent of the new child key
                     ' is ServerInfo.
+                    parentKey.Close()
                     parentKey = Registry.CurrentUser.OpenSubKey("Software\PrintDaemon\ServerInfo\", True)
                     If parentKey Is Nothing Then
                         ' ServerInfo is created here first, then reopened writable before its
@@ -139,6 +140,7 @@ Public Class RegistryUtil
                         key = Registry.CurrentUser.OpenSubKey("Software\PrintDaemon\ServerInfo\", True)
                         If Not key Is Nothing Then
                             parentKey.CreateSubKey(regKey & "\")
+                            key.Close()
                             key = Registry.CurrentUser.OpenSubKey("Software\PrintDaemon\ServerInfo\" & regKey & "\", True)
                         End If
                     Else
@@ -178,10 +180,9 @@ Public Class RegistryUtil
             End If
 
             If Not regKey Is Nothing Then
-                ' DeleteValue throws when a name is absent; the catch swallows it, so a missing
-                ' PrintCert also leaves PrintSocketPort in place.
-                regKey.DeleteValue("PrintCert")
-                regKey.DeleteValue("PrintSocketPort")
+                ' A name that is absent is skipped, so each value is removed on its own.
+                regKey.DeleteValue("PrintCert", False)
+                regKey.DeleteValue("PrintSocketPort", False)
             End If
         Catch ex As Exception
         Finally

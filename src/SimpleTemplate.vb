@@ -118,10 +118,8 @@ Public Class SimpleTemplate
     ''' </summary>
     ''' <returns>完整的模板字符串</returns>
     Public Function Generate_C() As String
-        ' Replacement rewrites the stored template, so after the first call the placeholders are
-        ' gone and later Fetch_C values have nothing to replace.
-        ParseTemplate_C()
-        Return Builer.ToString()
+        ' The stored template keeps its placeholders, so a later Fetch_C shows in the next call.
+        Return ParseTemplate_C()
     End Function
 
     ''' <summary>
@@ -129,10 +127,9 @@ Public Class SimpleTemplate
     ''' </summary>
     ''' <param name="filepath">文件路径</param>
     Public Sub Generate_C(ByVal filepath As String)
-        ParseTemplate_C()
         Dim fs As FileStream = New FileStream(filepath, FileMode.Create)
         Dim tw As StreamWriter = New StreamWriter(fs, Encoding.Default)
-        tw.Write(Builer.ToString())
+        tw.Write(ParseTemplate_C())
         ' Closing the writer already closes the FileStream.
         tw.Close()
         fs.Close()
@@ -143,21 +140,22 @@ Public Class SimpleTemplate
     ''' </summary>
     ''' <param name="output">待追加的StringBuilder实例</param>
     Public Sub Generate_C(ByVal output As StringBuilder)
-        ParseTemplate_C()
-        output.Append(Builer.ToString())
+        output.Append(ParseTemplate_C())
     End Sub
 
     ''' <summary>
     ''' 替换模板中的变量
     ''' </summary>
-    Protected Overridable Sub ParseTemplate_C()
+    Protected Overridable Function ParseTemplate_C() As String
+        Dim result As New StringBuilder(Builer.ToString())
         Dim key As String
         For Each key In Dictionay.Keys
             ' Replace is literal and case-sensitive, so the key must include the braces:
             ' Fetch_C("{total}", 5) turns "{total}" into "5". A Nothing value throws.
-            Builer.Replace(key, Dictionay(key).ToString)
+            result.Replace(key, Dictionay(key).ToString)
         Next
-    End Sub
+        Return result.ToString()
+    End Function
 
     ''' <summary>
     ''' 注销变量

@@ -568,17 +568,16 @@ Partial Public Class TemplateClass
                     ' The first line of the split text becomes the QR payload, and the QR command
                     ' has no {ENTER} after it. Every later line is printed centered as plain text,
                     ' each followed by its own {ENTER}.
-                    Dim infos As String() = orderItems.csInfoWithQrCode.Split(vbCrLf)
+                    Dim infos As String() = Split(orderItems.csInfoWithQrCode, vbCrLf)
                     Dim length As Integer = infos.Length
 
                     For i As Integer = 0 To length - 1
                         If i = 0 Then
-                            ' GetString decodes the command bytes as UTF-8. Any byte sequence that
-                            ' is not valid UTF-8 becomes U+FFFD, so the bytes reach the result
-                            ' unchanged only while they form valid UTF-8.
-                            resultValue &= "{ENTER}{CENTER}" & System.Text.Encoding.UTF8.GetString(GenerateQRCommand(orderItems.csInfoWithQrCode.Split(vbCrLf)(i)))
+                            ' GetString decodes the command bytes as ISO-8859-1, one character per
+                            ' byte, so every byte reaches the result unchanged.
+                            resultValue &= "{ENTER}{CENTER}" & System.Text.Encoding.GetEncoding("ISO-8859-1").GetString(GenerateQRCommand(Split(orderItems.csInfoWithQrCode, vbCrLf)(i)))
                         Else
-                            resultValue &= "{CENTER}" & orderItems.csInfoWithQrCode.Split(vbCrLf)(i) & "{ENTER}"
+                            resultValue &= "{CENTER}" & Split(orderItems.csInfoWithQrCode, vbCrLf)(i) & "{ENTER}"
                         End If
                     Next
                 End If

@@ -569,12 +569,12 @@ Partial Public Class TemplateClass
                     For col_idx = 0 To col_cnt - 1
                         If col_idx = 0 Then
                             ' The eats-qr-code tags are stripped before the payload is turned into
-                            ' printer command bytes. Those bytes are decoded as UTF-8 so they can
-                            ' travel through the string template. Byte sequences that are not
-                            ' valid UTF-8 are replaced by U+FFFD during that decoding. No {ENTER}
+                            ' printer command bytes. Those bytes are decoded as ISO-8859-1, one
+                            ' character per byte, so they travel unchanged through the string
+                            ' template. No {ENTER}
                             ' follows the QR command itself; the leading {ENTER} puts it on a
                             ' fresh line.
-                            result = result & "{ENTER}" & "{CENTER}" & Encoding.UTF8.GetString(GenerateQRCommand(orderItems.csInfoWithQrCode.Split(ControlChars.Cr)(col_idx).Replace("<eats-qr-code>", "").Replace("</eats-qr-code>", "")))
+                            result = result & "{ENTER}" & "{CENTER}" & Encoding.GetEncoding("ISO-8859-1").GetString(GenerateQRCommand(orderItems.csInfoWithQrCode.Split(ControlChars.Cr)(col_idx).Replace("<eats-qr-code>", "").Replace("</eats-qr-code>", "")))
                         Else
                             result = result & "{CENTER}" & orderItems.csInfoWithQrCode.Split(ControlChars.Cr)(col_idx) + "{ENTER}"
                         End If

@@ -351,7 +351,7 @@ Partial Public Class TemplateClass
         Try
             For i As Integer = 0 To Items.Count - 1
                 Dim Item = Items(i)
-                itemName = Trim(Item.name.Split("" & vbCrLf & "")(0))
+                itemName = Trim(Split(Item.name, vbCrLf)(0))
                 printCount = 0
                 itemNamePadded = MaskStyle_C(Mid_C(itemName, 1, padding), padding, " ", HorizontalAlignment.Left)
                 itemUnpadded = RTrim(itemNamePadded)
@@ -378,9 +378,9 @@ Partial Public Class TemplateClass
                 ' the 22-column name width and is not wrapped or capped like the first part. The
                 ' name is split again each time, so these parts come from the same split used for
                 ' the first line.
-                If Item.name.Split("" & vbCrLf & "").Length > 1 Then
-                    For pcount As Integer = 1 To Item.name.Split("" & vbCrLf & "").Length - 1
-                        result &= fontName & MaskStyle_C(Mid_C(Item.name.Split("" & vbCrLf & "")(pcount), 1, padding), padding, " ", HorizontalAlignment.Left) & "{FONT1}{ENTER}"
+                If Split(Item.name, vbCrLf).Length > 1 Then
+                    For pcount As Integer = 1 To Split(Item.name, vbCrLf).Length - 1
+                        result &= fontName & MaskStyle_C(Mid_C(Split(Item.name, vbCrLf)(pcount), 1, padding), padding, " ", HorizontalAlignment.Left) & "{FONT1}{ENTER}"
                     Next
                 End If
 

@@ -45,7 +45,7 @@ Partial Public Class TemplateClass
 
                 ' Only the text before the first line break goes on the priced line; the other
                 ' segments follow below it.
-                CurStr = Microsoft.VisualBasic.Trim(item.name.Split(vbCrLf)(0))
+                CurStr = Microsoft.VisualBasic.Trim(Split(item.name, vbCrLf)(0))
                 TextCount = 0
                 ' The name column is MaxWordCount - 12 wide because quantity (3) and price (9)
                 ' fill the rest; with the default 40 that is 28 + 3 + 9 = 40.
@@ -81,9 +81,9 @@ Partial Public Class TemplateClass
                     TextCount = TextCount + 1
                 End While
 
-                If item.name.Split(vbCrLf).Length > 1 Then
-                    For j As Integer = 1 To item.name.Split(vbCrLf).Length - 1
-                        CurStr = Microsoft.VisualBasic.Trim(item.name.Split(vbCrLf)(j))
+                If Split(item.name, vbCrLf).Length > 1 Then
+                    For j As Integer = 1 To Split(item.name, vbCrLf).Length - 1
+                        CurStr = Microsoft.VisualBasic.Trim(Split(item.name, vbCrLf)(j))
 
                         While CurStr.Length > 0
 
@@ -186,7 +186,7 @@ Partial Public Class TemplateClass
 
                 Dim item As JsonEntity.Items = Items(idx)
 
-                CurStr = Microsoft.VisualBasic.Trim(item.name.Split(vbCrLf)(0))
+                CurStr = Microsoft.VisualBasic.Trim(Split(item.name, vbCrLf)(0))
                 TextCount = 0
                 OneLine = CommonUtil.MaskStyle_C(Mid_C(CurStr, 1, MaxWordCount - 12), (MaxWordCount - 12), " ", System.Windows.Forms.HorizontalAlignment.Left)
                 OneLineCmp = RTrim(OneLine)
@@ -212,15 +212,13 @@ Partial Public Class TemplateClass
                     TextCount = TextCount + 1
                 End While
 
-                If item.name.Split(vbCrLf).Length > 1 Then
-                    For j As Integer = 1 To item.name.Split(vbCrLf).Length - 1
-                        CurStr = Microsoft.VisualBasic.Trim(item.name.Split(vbCrLf)(j))
+                If Split(item.name, vbCrLf).Length > 1 Then
+                    For j As Integer = 1 To Split(item.name, vbCrLf).Length - 1
+                        CurStr = Microsoft.VisualBasic.Trim(Split(item.name, vbCrLf)(j))
 
                         While CurStr.Length > 0
 
-                            ' Here the later name segments may run until 20 continuation lines in
-                            ' total, not 10.
-                            If TextCount = 20 Then
+                            If TextCount = 10 Then
                                 Exit While
                             End If
                             OneLine = CommonUtil.MaskStyle_C(Mid_C(CurStr, 1, MaxWordCount - 12), (MaxWordCount - 12), " ", System.Windows.Forms.HorizontalAlignment.Left)

@@ -215,18 +215,17 @@ Partial Public Class TemplateClass
                 If Nvl_C(orderItems.csInfoWithQrCode, "") = "" Then
                     result = result & "{ENTER}" & "{FONT2}" & MaskStyle_C(Mid_C(orderItems.csInfo, 1, 32), 32, " ", HorizontalAlignment.Center) & "{ENTER}" & "{FONT1}"
                 Else
-                    ' With Option Strict Off, vbCrLf is narrowed to its first character here, so
-                    ' the text is split on CR only and every line after the first keeps a leading
-                    ' LF.
-                    Dim totalLine As Integer = orderItems.csInfoWithQrCode.Split(vbCrLf).Length
+                    ' The text is split on each CR LF pair.
+                    Dim totalLine As Integer = Split(orderItems.csInfoWithQrCode, vbCrLf).Length
                     Dim intI As Integer = 0
                     For intI = 0 To totalLine - 1
                         If intI = 0 Then
                             ' Only the first line becomes the QR code; the command bytes are
-                            ' decoded as UTF-8 so they can be carried inside the returned string.
-                            result = result & "{ENTER}" & "{CENTER}" & System.Text.Encoding.UTF8.GetString(GenerateQRCommand(orderItems.csInfoWithQrCode.Split(vbCrLf)(intI)))
+                            ' decoded as ISO-8859-1, one character per byte, so they can be carried
+                            ' inside the returned string.
+                            result = result & "{ENTER}" & "{CENTER}" & System.Text.Encoding.GetEncoding("ISO-8859-1").GetString(GenerateQRCommand(Split(orderItems.csInfoWithQrCode, vbCrLf)(intI)))
                         Else
-                            result = result & "{CENTER}" & orderItems.csInfoWithQrCode.Split(vbCrLf)(intI) & "{ENTER}"
+                            result = result & "{CENTER}" & Split(orderItems.csInfoWithQrCode, vbCrLf)(intI) & "{ENTER}"
                         End If
                     Next
                 End If

@@ -50,7 +50,7 @@ Public Class WinUtil
 
     ' UNICODE版本 - Windows NT, XP, 2000, vista
     <DllImport("winspool.Drv", EntryPoint:="OpenPrinterW", ExactSpelling:=True, CharSet:=CharSet.Unicode, SetLastError:=True, CallingConvention:=CallingConvention.StdCall)> _
-    Public Shared Function OpenPrinter_C(ByVal src As String, ByRef hPrinter As IntPtr, ByVal pd As Int64) As Boolean
+    Public Shared Function OpenPrinter_C(ByVal src As String, ByRef hPrinter As IntPtr, ByVal pd As IntPtr) As Boolean
     End Function
 
     ''' <summary>
@@ -97,51 +97,51 @@ Public Class WinUtil
     ''' ExactSpelling makes the runtime look up each entry point by exactly this name. A missing
     ''' export raises EntryPointNotFoundException on the first call, not at load.
     ''' </summary>
-    <DllImport("dlportio.dll", EntryPoint:="DlPortReadPortUchar_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    <DllImport("dlportio.dll", EntryPoint:="DlPortReadPortUchar", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
     Public Shared Function DlPortReadPortUchar_C(ByVal Port As Int32) As Byte
     End Function
 
-    <DllImport("dlportio.dll", EntryPoint:="DlPortReadPortUshort_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    <DllImport("dlportio.dll", EntryPoint:="DlPortReadPortUshort", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
     Public Shared Function DlPortReadPortUshort_C(ByVal Port As Int32) As Int16
     End Function
 
-    <DllImport("dlportio.dll", EntryPoint:="DlPortReadPortUlong_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    <DllImport("dlportio.dll", EntryPoint:="DlPortReadPortUlong", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
     Public Shared Function DlPortReadPortUlong_C(ByVal Port As Int32) As Int32
     End Function
 
-    <DllImport("dlportio.dll", EntryPoint:="DlPortReadPortBufferUchar_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    <DllImport("dlportio.dll", EntryPoint:="DlPortReadPortBufferUchar", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
     Public Shared Sub DlPortReadPortBufferUchar_C(ByVal Port As Int32, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Buffer As String, ByVal Count As Int32)
     End Sub
 
-    <DllImport("dlportio.dll", EntryPoint:="DlPortReadPortBufferUshort_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    <DllImport("dlportio.dll", EntryPoint:="DlPortReadPortBufferUshort", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
     Public Shared Sub DlPortReadPortBufferUshort_C(ByVal Port As Int32, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Buffer As String, ByVal Count As Int32)
     End Sub
 
-    <DllImport("dlportio.dll", EntryPoint:="DlPortReadPortBufferUlong_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    <DllImport("dlportio.dll", EntryPoint:="DlPortReadPortBufferUlong", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
     Public Shared Sub DlPortReadPortBufferUlong_C(ByVal Port As Int32, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Buffer As String, ByVal Count As Int32)
     End Sub
 
-    <DllImport("dlportio.dll", EntryPoint:="DlPortWritePortUchar_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    <DllImport("dlportio.dll", EntryPoint:="DlPortWritePortUchar", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
     Public Shared Sub DlPortWritePortUchar_C(ByVal Port As Int32, ByVal Value As Byte)
     End Sub
 
-    <DllImport("dlportio.dll", EntryPoint:="DlPortWritePortUshort_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    <DllImport("dlportio.dll", EntryPoint:="DlPortWritePortUshort", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
     Public Shared Sub DlPortWritePortUshort_C(ByVal Port As Int32, ByVal Value As Int16)
     End Sub
 
-    <DllImport("dlportio.dll", EntryPoint:="DlPortWritePortUlong_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    <DllImport("dlportio.dll", EntryPoint:="DlPortWritePortUlong", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
     Public Shared Sub DlPortWritePortUlong_C(ByVal Port As Int32, ByVal Value As Int32)
     End Sub
 
-    <DllImport("dlportio.dll", EntryPoint:="DlPortWritePortBufferUchar_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    <DllImport("dlportio.dll", EntryPoint:="DlPortWritePortBufferUchar", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
     Public Shared Sub DlPortWritePortBufferUchar_C(ByVal Port As Int32, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Buffer As String, ByVal Count As Int32)
     End Sub
 
-    <DllImport("dlportio.dll", EntryPoint:="DlPortWritePortBufferUshort_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    <DllImport("dlportio.dll", EntryPoint:="DlPortWritePortBufferUshort", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
     Public Shared Sub DlPortWritePortBufferUshort_C(ByVal Port As Int32, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Buffer As String, ByVal Count As Int32)
     End Sub
 
-    <DllImport("dlportio.dll", EntryPoint:="DlPortWritePortBufferUlong_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    <DllImport("dlportio.dll", EntryPoint:="DlPortWritePortBufferUlong", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
     Public Shared Sub DlPortWritePortBufferUlong_C(ByVal Port As Int32, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef Buffer As String, ByVal Count As Int32)
     End Sub
 
@@ -201,11 +201,11 @@ Public Class WinUtil
         Public wReserved1 As Int16
     End Structure
 
-    <DllImport("kernel32.dll", EntryPoint:="GetCommState_C", CharSet:=CharSet.Auto, SetLastError:=True)> _
+    <DllImport("kernel32.dll", EntryPoint:="GetCommState", CharSet:=CharSet.Auto, SetLastError:=True)> _
     Public Shared Function GetCommState_C(ByVal nCid As IntPtr, ByRef lpDCB As DCB_C) As Boolean
     End Function
 
-    <DllImport("kernel32.dll", EntryPoint:="SetCommState_C", CharSet:=CharSet.Auto, SetLastError:=True)> _
+    <DllImport("kernel32.dll", EntryPoint:="SetCommState", CharSet:=CharSet.Auto, SetLastError:=True)> _
     Public Shared Function SetCommState_C(ByVal nCid As IntPtr, ByRef lpDCB As DCB_C) As Boolean
     End Function
 
@@ -222,11 +222,11 @@ Public Class WinUtil
         Public WriteTotalTimeoutConstant As Int32
     End Structure
 
-    <DllImport("kernel32.dll", EntryPoint:="GetCommTimeouts_C", CharSet:=CharSet.Auto, SetLastError:=True)> _
+    <DllImport("kernel32.dll", EntryPoint:="GetCommTimeouts", CharSet:=CharSet.Auto, SetLastError:=True)> _
     Public Shared Function GetCommTimeouts_C(ByVal hFile As IntPtr, ByRef lpCommTimeouts As COMMTIMEOUTS_C) As Boolean
     End Function
 
-    <DllImport("kernel32.dll", EntryPoint:="SetCommTimeouts_C", CharSet:=CharSet.Auto, SetLastError:=True)> _
+    <DllImport("kernel32.dll", EntryPoint:="SetCommTimeouts", CharSet:=CharSet.Auto, SetLastError:=True)> _
     Public Shared Function SetCommTimeouts_C(ByVal hFile As IntPtr, ByRef lpCommTimeouts As COMMTIMEOUTS_C) As Boolean
     End Function
 
@@ -234,20 +234,20 @@ Public Class WinUtil
     ''' lpOverlapped is IntPtr.Zero for a synchronous write; the byte array is pinned only for the
     ''' duration of the call.
     ''' </summary>
-    <DllImport("kernel32.dll", EntryPoint:="WriteFile_C", CharSet:=CharSet.Auto, SetLastError:=True)> _
+    <DllImport("kernel32.dll", EntryPoint:="WriteFile", CharSet:=CharSet.Auto, SetLastError:=True)> _
     Public Shared Function WriteFile_C(ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToWrite As Int32, ByRef lpNumberOfBytesWritten As Int32, ByVal lpOverlapped As IntPtr) As Boolean
     End Function
 
-    <DllImport("kernel32.dll", EntryPoint:="ReadFile_C", CharSet:=CharSet.Auto, SetLastError:=True)> _
+    <DllImport("kernel32.dll", EntryPoint:="ReadFile", CharSet:=CharSet.Auto, SetLastError:=True)> _
     Public Shared Function ReadFile_C(ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToRead As Int32, ByRef lpNumberOfBytesRead As Int32, ByVal lpOverlapped As IntPtr) As Boolean
     End Function
 
-    <DllImport("kernel32.dll", EntryPoint:="CloseHandle_C", CharSet:=CharSet.Auto, SetLastError:=True)> _
+    <DllImport("kernel32.dll", EntryPoint:="CloseHandle", CharSet:=CharSet.Auto, SetLastError:=True)> _
     Public Shared Function CloseHandle_C(ByVal hObject As IntPtr) As Boolean
     End Function
 
-    <DllImport("kernel32.dll", EntryPoint:="GetLastError_C", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Public Shared Function GetLastError_C() As Int64
+    <DllImport("kernel32.dll", EntryPoint:="GetLastError", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
+    Public Shared Function GetLastError_C() As Int32
     End Function
 
 #End Region

@@ -164,6 +164,8 @@ Public Class fMain_C
                 data = String.Empty
                 p_msg = String.Empty
                 Dim readByte As Integer
+                ' One decoder per connection keeps a character split between two chunks whole.
+                Dim decoder As Decoder = Encoding.UTF8.GetDecoder()
                 ' An incoming connection needs to be processed.
 
                 While True
@@ -174,22 +176,25 @@ Public Class fMain_C
                         readByte = handler.Receive(bytes)
                         ' Chunks accumulate until the {EOF} marker arrives, so a request may span
                         ' several Receive calls.
-                        data += Encoding.UTF8.GetString(bytes, 0, readByte)
-                        ' A zero-byte read with nothing buffered means the client closed the
-                        ' connection.
-                        If data.Equals("") Then
+                        Dim chars As Char() = New Char(decoder.GetCharCount(bytes, 0, readByte) - 1) {}
+                        decoder.GetChars(bytes, 0, readByte, chars, 0)
+                        data += New String(chars)
+                        ' A zero-byte read means the client closed the connection; an unfinished
+                        ' request is dropped.
+                        If readByte = 0 Then
                             Exit While
                         End If
                         ' Each request ends with {EOF}, and several requests can follow on one
-                        ' connection. The reply is sent without any terminator.
-                        If data.IndexOf("{EOF}") > -1 Then
-                            p_msg = ProcessRun(data)
+                        ' connection, even in one chunk. The reply is sent without any terminator.
+                        While data.IndexOf("{EOF}") > -1
+                            Dim request As String = data.Substring(0, data.IndexOf("{EOF}") + 5)
+                            data = data.Substring(request.Length)
+                            p_msg = ProcessRun(request)
                             resetControl(Me.rtbMsg)
-                            setTextToControl(Me.rtbMsg, String.Format("Text received : {0}", data))
-                            data = String.Empty
+                            setTextToControl(Me.rtbMsg, String.Format("Text received : {0}", request))
                             Dim msg As Byte() = Encoding.UTF8.GetBytes(p_msg)
                             handler.Send(msg)
-                        End If
+                        End While
                     Catch ex As Exception
                         LogUtil.WriteStatusLog_C("[POS PrintDaemon] error - " & ex.ToString())
                         Exit While
@@ -248,7 +253,8 @@ Public Class fMain_C
             LogUtil.WriteStatusLog_C("[POS PrintDaemon] " + CommonUtil.Nvl_C(jsonObj.type) + vbNewLine + data)
 
             ' Reply codes: 100 for a failed print or any exception while handling the request, 200
-            ' for a failed detection, and 300 for an unknown type, which is echoed back.
+            ' for a failed port listing or detection, and 300 for an unknown type, which is echoed
+            ' back.
             Select Case CommonUtil.Nvl_C(jsonObj.type)
                 Case "PRINT_REQUEST"
                     If printRun(jsonObj.payload) Then
@@ -340,7 +346,7 @@ Public Class fMain_C
 
             ' POS58 keeps the 32 or 40 column count and waits 2500 ms between the two prints.
             ' Other printers use maxTextPerLine (default 42) and wait 1000 ms.
-            If payload.printerType.Equals("POS58") Then
+            If CommonUtil.Nvl_C(payload.printerType).Equals("POS58") Then
                 result = BillPrintRun(portName, baudRate, result_A, lineCount)
                 CommonUtil.Delay_C(2500)
                 BillPrintRun(portName, baudRate, result_B, lineCount)
@@ -408,6 +414,8 @@ Public Class fMain_C
                     comList.Add(keyCom.GetValue(keyCom.GetValueNames(i)).ToString())
                 Next
             End If
+            If keyCom IsNot Nothing Then keyCom.Close()
+            key.Close()
 
             '인식된 프린터 정보 취득
             For Each printer In PrinterSettings.InstalledPrinters
@@ -418,6 +426,7 @@ Public Class fMain_C
             result = JsonConvert.SerializeObject(jsonObj)
 
         Catch ex As Exception
+            result = GetErrorJson("200", "프린트 정보요청에 실패했습니다.")
             LogUtil.WriteStatusLog_C("[POS PrintDaemon] error - " & ex.ToString())
         End Try
 
@@ -446,6 +455,8 @@ Public Class fMain_C
                     comList.Add(keyComm.GetValue(keyComm.GetValueNames(i)).ToString())
                 Next
             End If
+            If keyComm IsNot Nothing Then keyComm.Close()
+            key.Close()
 
             bpsList.Add("9600")
             bpsList.Add("19200")

@@ -20,6 +20,10 @@ Public Class DaemonTests
     <Fact>
     Public Sub Start_TakesNextFreePortAndAnswersBadRequests()
         Assert.Equal(12111, daemon.Port)
+        ' A client that leaves in the middle of a request holds up nobody after it.
+        Using client As New Net.Sockets.TcpClient("127.0.0.1", daemon.Port)
+            client.GetStream().Write(Encoding.UTF8.GetBytes("{""type"":"), 0, 8)
+        End Using
         Dim unknown As JObject = daemon.Send("{""type"":""HELLO""}")
         Assert.Equal("ERROR", unknown("type").ToString())
         Assert.Equal("300", unknown("payload")("code").ToString())
@@ -44,6 +48,17 @@ Public Class DaemonTests
         Assert.Contains("매장 보관용", paper.Substring(store))
         Assert.Equal(2, Regex.Matches(paper, Regex.Escape(Cut)).Count)
         Assert.Matches("(?<!-)-{" & rule & "}(?!-)", paper)
+    End Sub
+
+    <Fact>
+    Public Sub PrintOrder_SendsTheQrCommandByteForByte()
+        Dim request As JObject = JObject.Parse(daemon.Order(daemon.SerialPort, "POS80", "ORDER"))
+        Dim url As String = "https://example.com/" & New String("q"c, 130)
+        request("payload")("orderItems")(0)("csInfoWithQrCode") = url & vbCr & "문의 1600-0000"
+        Dim reply As JObject = Nothing
+        Dim paper As String = Encoding.GetEncoding("ISO-8859-1").GetString(daemon.Printed(Path.Combine(daemon.StubDir, "paper.bin"), Sub() reply = daemon.Send(request.ToString())))
+        Assert.Equal("PRINT_RESPONSE", reply("type").ToString())
+        Assert.Contains(Encoding.GetEncoding("ISO-8859-1").GetString(TemplateClass.GenerateQRCommand(url)), paper)
     End Sub
 
     <Fact>
@@ -110,6 +125,17 @@ Public Class DaemonTests
         Dim document As String = Encoding.UTF8.GetString(bytes)
         Assert.True(document.IndexOf("[고객용]") >= 0 AndAlso document.IndexOf("[매장용]") > document.IndexOf("[고객용]"), document)
         Assert.Contains("불고기 덮밥", document)
+
+        ' A printer that cannot take the document is no success.
+        Dim spool As String = Path.Combine(daemon.StubDir, "spool", "ReceiptPrinter.prn")
+        File.Move(spool, spool & ".kept")
+        Directory.CreateDirectory(spool)
+        Try
+            Assert.Equal("100", daemon.Send(daemon.Order("ReceiptPrinter", "POS80", "ORDER"))("payload")("code").ToString())
+        Finally
+            Directory.Delete(spool)
+            File.Move(spool & ".kept", spool)
+        End Try
     End Sub
 
     <Fact>

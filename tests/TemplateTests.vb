@@ -14,6 +14,29 @@ Public Class TemplateTests
         Assert.Equal(" 가  ", CommonUtil.MaskStyle_C("가", 5, " ", HorizontalAlignment.Center))
         Assert.Equal("longer", CommonUtil.MaskStyle_C("longer", 3, " ", HorizontalAlignment.Left))
         Assert.Equal("   ", CommonUtil.MaskStyle_C(Nothing, 3, " ", HorizontalAlignment.Left))
+        Assert.Equal("a가", ModUtil.MidW_C("a가나", 1, 4))
+    End Sub
+
+    <Fact>
+    Public Sub SimpleTemplate_GeneratesEachTimeFromThePlaceholders()
+        Dim template As New SimpleTemplate
+        template.AppendTemplateFromString_C("No. {order_no}")
+        template.Fetch_C("{order_no}", "A1")
+        Assert.Equal("No. A1", template.Generate_C())
+        template.Fetch_C("{order_no}", "B2")
+        Assert.Equal("No. B2", template.Generate_C())
+    End Sub
+
+    <Fact>
+    Public Sub CsInfo_SplitsLinesOnCrLfAndCarriesTheQrCommandByteForByte()
+        Dim order As JsonEntity.OrderItem = SampleOrder()
+        Dim url As String = "https://example.com/" & New String("q"c, 130)
+        order.csInfoWithQrCode = url & vbCrLf & "문의 1600-0000"
+        Dim qr As String = Encoding.GetEncoding("ISO-8859-1").GetString(TemplateClass.GenerateQRCommand(url))
+        Dim template As New TemplateClass
+        For Each text As String In {template.ReceiptCodeValue40_C("{CS정보}", order, "1", "42"), template.ReceiptCodeValue32_C("{CS정보}", order, "1")}
+            Assert.Contains("{CENTER}" & qr & "{CENTER}문의 1600-0000{ENTER}", text)
+        Next
     End Sub
 
     <Fact>
