@@ -61,7 +61,6 @@ Public Class RawPrinterUtil
         Dim bytes(fs.Length) As Byte
         ' Destination address.
         Dim unmanagedBytes As IntPtr = Runtime.InteropServices.Marshal.AllocCoTaskMem(CType(fs.Length, Int32))
-        Dim nLength As Int32
 
         ' Read the contents of the file into the array.
         bytes = br.ReadBytes(CType(fs.Length, Int32))

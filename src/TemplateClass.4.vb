@@ -1,4 +1,3 @@
-Imports PrintDaemon.V6Printing
 Imports Newtonsoft.Json
 
 Partial Public Class TemplateClass

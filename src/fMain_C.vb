@@ -292,7 +292,7 @@ Public Class fMain_C
     End Function
 
 
-    Private Function printRun(ByVal payload As JsonEntity.PayLoad) As String
+    Private Function printRun(ByVal payload As JsonEntity.PayLoad) As Boolean
         Dim result As Boolean = True
         Dim baudRate As Integer
         Dim portName As String
@@ -392,6 +392,7 @@ Public Class fMain_C
             Return billPrinter.PrintDriveBill_C(portName, template)
         End If
 
+        Return False
     End Function
 
 
@@ -399,7 +400,7 @@ Public Class fMain_C
     ''' The list mixes serial port names from the SERIALCOMM registry key with installed printer
     ''' names. BillPrintRun accepts either as comPort.
     ''' </summary>
-    Private Function ComInfoList()
+    Private Function ComInfoList() As String
         Dim result As String = String.Empty
         Dim jsonObj As JsonEntity.InfoSuccessResult
         Try
