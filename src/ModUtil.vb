@@ -13,11 +13,11 @@ Module ModUtil
         '-----------------------------------------------------------------------------
         Mid_C = ""
         Dim newSp As Integer = 1
-        Dim nenLnCounter As Integer
+        Dim charIndex As Integer
 
 
-        For nenLnCounter = 1 To Str.Length
-            If (Asc(Mid(Str, nenLnCounter, 1)) < 0) Then
+        For charIndex = 1 To Str.Length
+            If (Asc(Mid(Str, charIndex, 1)) < 0) Then
                 newSp = newSp + 2
             Else
                 newSp = newSp + 1
@@ -26,7 +26,7 @@ Module ModUtil
             ' Keeps a character when its last column is in StartPoint..StartPoint+StrLength-1.
             ' StrLength <= 0 yields "", and a null Str throws at Str.Length.
             If (StartPoint < newSp And newSp <= (StartPoint + StrLength)) Then
-                Mid_C = Mid_C & Mid(Str, nenLnCounter, 1)
+                Mid_C = Mid_C & Mid(Str, charIndex, 1)
             End If
         Next
 
@@ -43,18 +43,18 @@ Module ModUtil
         '-----------------------------------------------------------------------------
         MidW_C = ""
         Dim newSp As Integer = 1
-        Dim nenLnCounter As Integer
+        Dim charIndex As Integer
 
 
-        For nenLnCounter = 1 To Str.Length
-            If (AscW(Mid(Str, nenLnCounter, 1)) > 127) Then
+        For charIndex = 1 To Str.Length
+            If (AscW(Mid(Str, charIndex, 1)) > 127) Then
                 newSp = newSp + 2
             Else
                 newSp = newSp + 1
             End If
 
             If (StartPoint < newSp And newSp <= (StartPoint + StrLength)) Then
-                MidW_C = MidW_C & Mid(Str, nenLnCounter, 1)
+                MidW_C = MidW_C & Mid(Str, charIndex, 1)
             End If
         Next
 

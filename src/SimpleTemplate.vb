@@ -12,9 +12,9 @@ Public Class SimpleTemplate
     ''' True makes keys case-insensitive, so Fetch_C("Name", …) and Fetch_C("NAME", …) set the same
     ''' entry.
     ''' </summary>
-    Private Dictionay As New HybridDictionary(True)
+    Private Variables As New HybridDictionary(True)
 
-    Private Builer As New StringBuilder()
+    Private Builder As New StringBuilder()
 
     ''' <summary>
     ''' No IgnoreCase option is given, so only lower-case names such as {order_no} match here.
@@ -25,7 +25,7 @@ Public Class SimpleTemplate
         Get
             ' Each occurrence is listed, so a name used twice appears twice; with no matches an
             ' empty array is returned.
-            Dim m As MatchCollection = VariablePattern.Matches(Builer.ToString())
+            Dim m As MatchCollection = VariablePattern.Matches(Builder.ToString())
             Dim count As Integer = m.Count
             Dim ret As String() = New String(count - 1) {}
             For i As Integer = 0 To count - 1
@@ -47,9 +47,9 @@ Public Class SimpleTemplate
 
             str = sr.ReadLine()
             While str IsNot Nothing
-                Builer.Append(str)
+                Builder.Append(str)
                 ' ReadLine strips CR/LF, so every line, the last included, ends with a single LF.
-                Builer.Append(vbLf)
+                Builder.Append(vbLf)
                 str = sr.ReadLine()
             End While
 
@@ -66,7 +66,7 @@ Public Class SimpleTemplate
     ''' <param name="str">模板字符串</param>
     Public Sub AppendTemplateFromString_C(ByVal str As String)
         ' No line break is added between appended pieces.
-        Builer.Append(str)
+        Builder.Append(str)
     End Sub
 
     ''' <summary>
@@ -74,7 +74,7 @@ Public Class SimpleTemplate
     ''' </summary>
     Public Sub Clear_C()
         ' Only the template text is cleared; fetched variables remain.
-        Builer.Remove(0, Builer.Length)
+        Builder.Remove(0, Builder.Length)
     End Sub
 
     ''' <summary>
@@ -106,10 +106,10 @@ Public Class SimpleTemplate
     ''' <param name="val">变量值，一般为String类型，但也可以为其他类型</param>
     Public Sub Fetch_C(ByVal variable As String, ByVal val As Object)
         ' A repeated name replaces the earlier value.
-        If Dictionay.Contains(variable) Then
-            Dictionay(variable) = val
+        If Variables.Contains(variable) Then
+            Variables(variable) = val
         Else
-            Dictionay.Add(variable, val)
+            Variables.Add(variable, val)
         End If
     End Sub
 
@@ -147,12 +147,12 @@ Public Class SimpleTemplate
     ''' 替换模板中的变量
     ''' </summary>
     Protected Overridable Function ParseTemplate_C() As String
-        Dim result As New StringBuilder(Builer.ToString())
+        Dim result As New StringBuilder(Builder.ToString())
         Dim key As String
-        For Each key In Dictionay.Keys
+        For Each key In Variables.Keys
             ' Replace is literal and case-sensitive, so the key must include the braces:
             ' Fetch_C("{total}", 5) turns "{total}" into "5". A Nothing value throws.
-            result.Replace(key, Dictionay(key).ToString)
+            result.Replace(key, Variables(key).ToString)
         Next
         Return result.ToString()
     End Function
@@ -162,8 +162,8 @@ Public Class SimpleTemplate
     ''' </summary>
     ''' <param name="variable">变量名</param>
     Public Sub UnFetch_C(ByVal variable As String)
-        If Dictionay.Contains(variable) Then
-            Dictionay.Remove(variable)
+        If Variables.Contains(variable) Then
+            Variables.Remove(variable)
         End If
     End Sub
 
@@ -171,6 +171,6 @@ Public Class SimpleTemplate
     ''' 注销所有变量
     ''' </summary>
     Public Sub UnFetchAll_C()
-        Dictionay.Clear()
+        Variables.Clear()
     End Sub
 End Class

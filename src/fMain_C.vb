@@ -16,7 +16,7 @@ Public Class fMain_C
     Public listener As Socket
     Public handler As Socket
     Public iSocketPort As Integer
-    Private Thread1 As Thread
+    Private listenerThread As Thread
     Public Shared data As String = String.Empty
 
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -87,8 +87,8 @@ Public Class fMain_C
             End If
             iSocketPort = iSocketPort + 1
         Next
-        Thread1 = New Thread(New ThreadStart(AddressOf Me.StartListening))
-        Thread1.Start()
+        listenerThread = New Thread(New ThreadStart(AddressOf Me.StartListening))
+        listenerThread.Start()
         timerThreadRun.Enabled = True
     End Sub
 
@@ -210,7 +210,7 @@ Public Class fMain_C
         Catch ex As Exception
             LogUtil.WriteStatusLog_C("[POS PrintDaemon] error - " & ex.ToString())
             ' Ends the listener thread so the timer sees it is no longer alive and starts another.
-            Thread1.Abort()
+            listenerThread.Abort()
         End Try
     End Sub
 
@@ -443,7 +443,7 @@ Public Class fMain_C
         Dim jsonObj As JsonEntity.DetectListResponse_Payload_Content_Detect
         Dim jsonParentObj As JsonEntity.DetectListSuccessResult
         Try
-            Dim PrintUtil As PrintUtil = New PrintUtil
+            Dim printer As PrintUtil = New PrintUtil
 
             jsonParentObj = New JsonEntity.DetectListSuccessResult
             Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("HARDWARE")
@@ -471,18 +471,18 @@ Public Class fMain_C
                         Try
                             ' The return value is not used; IsOpen below decides whether the port
                             ' is probed.
-                            PrintUtil.ComOpen_C(comList(j), bpsList(k))
-                            PrintUtil.PrintCommandInit_C()
+                            printer.ComOpen_C(comList(j), bpsList(k))
+                            printer.PrintCommandInit_C()
 
-                            If PrintUtil.IsOpen Then
-                                PrintUtil.PrinterCheck_C()
+                            If printer.IsOpen Then
+                                printer.PrinterCheck_C()
                                 ' Only ports whose printer reports ready are listed, together with
                                 ' the paper type it reports.
-                                If PrintUtil.IsPrinterReady Then
+                                If printer.IsPrinterReady Then
                                     jsonObj = New JsonEntity.DetectListResponse_Payload_Content_Detect
                                     jsonObj.com = comList(j)
                                     jsonObj.baudRate = bpsList(k)
-                                    jsonObj.info = PrintUtil.PrintPaperType
+                                    jsonObj.info = printer.PrintPaperType
                                     jsonParentObj.payload.content.detectList.Add(jsonObj)
                                 End If
 
@@ -492,13 +492,12 @@ Public Class fMain_C
                         Finally
                             ' The port is closed after every attempt, even a failed one, so the
                             ' next rate can reopen it.
-                            PrintUtil.ComClose_C()
+                            printer.ComClose_C()
                         End Try
                     Next
                 Next
             End If
 
-            PrintUtil = Nothing
             result = JsonConvert.SerializeObject(jsonParentObj)
 
         Catch ex As Exception
@@ -514,10 +513,10 @@ Public Class fMain_C
     ''' For example, a Bind failure on 12112 makes the next tick try 12113.
     ''' </summary>
     Private Sub timerThreadRun_Tick(sender As Object, e As EventArgs) Handles timerThreadRun.Tick
-        While Not Thread1.IsAlive
-            Thread1 = New Thread(New ThreadStart(AddressOf Me.StartListening))
+        While Not listenerThread.IsAlive
+            listenerThread = New Thread(New ThreadStart(AddressOf Me.StartListening))
             iSocketPort = iSocketPort + 1
-            Thread1.Start()
+            listenerThread.Start()
         End While
 
     End Sub
