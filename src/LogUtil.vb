@@ -40,7 +40,6 @@ Public Class LogUtil
             End If
 
             Monitor.Enter(fs)
-            sw = Nothing
             sw = New StringWriter
             ' A null or empty message writes a dashed separator line with no timestamp.
             If String.IsNullOrEmpty(logData) Then
@@ -108,7 +107,6 @@ Public Class LogUtil
             End If
 
             Monitor.Enter(fs)
-            sw = Nothing
             sw = New StringWriter
             If String.IsNullOrEmpty(logData) Then
                 sw.WriteLine("------------------------------------------")
@@ -166,7 +164,6 @@ Public Class LogUtil
             End If
 
             Monitor.Enter(fs)
-            sw = Nothing
             sw = New StringWriter
             ' A null or empty message writes a dashed separator line with no timestamp.
             If String.IsNullOrEmpty(logData) Then

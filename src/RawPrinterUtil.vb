@@ -57,8 +57,8 @@ Public Class RawPrinterUtil
         Dim fs As New FileStream(szFileName, FileMode.Open)
         ' Create a BinaryReader on the file.
         Dim br As New BinaryReader(fs)
-        ' Dim an array of bytes large enough to hold the file's contents.
-        Dim bytes(fs.Length) As Byte
+        ' The array that receives the file's contents.
+        Dim bytes As Byte()
         ' Destination address.
         Dim unmanagedBytes As IntPtr = Runtime.InteropServices.Marshal.AllocCoTaskMem(CType(fs.Length, Int32))
 

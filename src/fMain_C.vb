@@ -70,11 +70,6 @@ Public Class fMain_C
         Me.WindowState = FormWindowState.Minimized
         Me.Visible = False
         Me.Opacity = 0
-        Me.Visible = False
-        Me.Hide()
-        cTray.Visible = True
-        Me.Visible = False
-        Me.WindowState = FormWindowState.Minimized
         ' -1 marks the port as not ready until StartListening overwrites it with the bound port.
         RegistryUtil.SetValue_C("PrintSocketPort", "-1", False, RegistryValueKind.String)
         iSocketPort = 12110
@@ -134,7 +129,7 @@ Public Class fMain_C
     Delegate Sub resetCtrl(ByVal ctr As Control)
     Public Sub StartListening()
         Try
-            Dim bytes As Byte() = New Byte(1023) {}
+            Dim bytes As Byte()
             ' Establish the local endpoint for the socket. Dns.GetHostName
             ' returns the name of the host running the application.
             Dim ipHostInfo As IPHostEntry = Dns.GetHostEntry(Dns.GetHostName())
