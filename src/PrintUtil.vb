@@ -75,13 +75,14 @@ Public Class PrintUtil
     Public Sub PrintBill_C(ByVal template As String)
         Dim text As String = CommandText_C(template)
         Dim ks As Encoding = Encoding.GetEncoding("ks_c_5601-1987")
+        Dim latin1 As Encoding = Encoding.GetEncoding("ISO-8859-1")
         Dim data As New List(Of Byte)
         Dim start As Integer = 0
         Dim command As Integer = text.IndexOf(ChrW(29) & "(k", StringComparison.Ordinal)
         While command > -1 AndAlso command + 4 < text.Length
             data.AddRange(ks.GetBytes(text.Substring(start, command - start)))
             start = Math.Min(command + 5 + AscW(text(command + 3)) + AscW(text(command + 4)) * 256, text.Length)
-            data.AddRange(Encoding.GetEncoding("ISO-8859-1").GetBytes(text.Substring(command, start - command)))
+            data.AddRange(latin1.GetBytes(text.Substring(command, start - command)))
             command = text.IndexOf(ChrW(29) & "(k", start, StringComparison.Ordinal)
         End While
         data.AddRange(ks.GetBytes(text.Substring(start)))

@@ -146,7 +146,7 @@ Public Class fMain_C
 
             ' InitForm stores -1 before this thread starts, so the port is written here only after
             ' Bind and Listen succeed. A stored port was actually listening when it was written.
-            RegistryUtil.SetValue_C("PrintSocketPort", iSocketPort & "", False, RegistryValueKind.String)
+            RegistryUtil.SetValue_C("PrintSocketPort", iSocketPort.ToString(), False, RegistryValueKind.String)
             LogUtil.WriteStatusLog_C("[POS PrintDaemon] sockerServer: start")
             ' Start listening for connections.
             While True
